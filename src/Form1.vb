@@ -213,7 +213,7 @@ Public Class Form1
                 picBox.Refresh()
                 Application.DoEvents()
                 ' File names are column x row, e.g. 2x1.JPG is the third column of the second row.
-                dFilePath = sTargetFolder & "\" & x & "x" & y & ".JPG"
+                dFilePath = sTargetFolder & Path.DirectorySeparatorChar & x & "x" & y & ".JPG"
                 picBox.Image.Save(dFilePath, Imaging.ImageFormat.Jpeg)
 
                 ' Each index line holds file name, left, top, right and bottom in ground units.
@@ -228,7 +228,7 @@ Public Class Form1
         bmp = Nothing
 
         '---------------------------------------
-        Dim fileName As String = sTargetFolder & "\Index.INX"
+        Dim fileName As String = sTargetFolder & Path.DirectorySeparatorChar & "Index.INX"
         File.WriteAllText(fileName, sIndex)
 
         Return True
@@ -272,7 +272,7 @@ Public Class Form1
         ' pixel X, or the ratio is Infinity or NaN.
         Dim dPixToLLat As Double = dXDiff / dPixDiff
 
-        Dim sJGWFile = Path.ChangeExtension(sNewJPG, "JGW")
+        Dim sJGWFile = Path.ChangeExtension(sNewJPG, ".jgw")
         Dim wr = New StreamWriter(sJGWFile)
 
         ' Ground X of the image's left edge (pixel X 0). With the numbers above, 100 - 20*2 = 60.
@@ -469,7 +469,7 @@ Public Class Form1
     Private Sub btnSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSave.Click
 
         'Delete and reset zip
-        Dim sZipFile As String = Path.GetDirectoryName(_sLoadedJPG) & "\" & txtOverlayName.Text & "-" & txtLayerName.Text & ".zip"
+        Dim sZipFile As String = Path.GetDirectoryName(_sLoadedJPG) & Path.DirectorySeparatorChar & txtOverlayName.Text & "-" & txtLayerName.Text & ".zip"
         If MessageBox.Show("Save as " & sZipFile, "Save", MessageBoxButtons.OKCancel) = Windows.Forms.DialogResult.Cancel Then Exit Sub
 
         pelritoUtils.DeleteFile(sZipFile)
@@ -480,7 +480,7 @@ Public Class Form1
             Exit Sub
         End If
 
-        Dim sNewJPG = Path.GetDirectoryName(_sLoadedJPG) & "\" & Path.GetFileNameWithoutExtension(_sLoadedJPG) & " rotated.JPG"
+        Dim sNewJPG = Path.GetDirectoryName(_sLoadedJPG) & Path.DirectorySeparatorChar & Path.GetFileNameWithoutExtension(_sLoadedJPG) & " rotated.JPG"
         pelritoUtils.DeleteFile(sNewJPG)
         If File.Exists(sNewJPG) Then
             MessageBox.Show("Unable to Temp JPG")
@@ -492,7 +492,7 @@ Public Class Form1
 
         SaveJGWFile(sNewJPG, iLrgWid, iLrgHgt)
 
-        Dim sTargetFolder = Path.GetDirectoryName(_sLoadedJPG) & "\" & Path.GetFileNameWithoutExtension(_sLoadedJPG)
+        Dim sTargetFolder = Path.GetDirectoryName(_sLoadedJPG) & Path.DirectorySeparatorChar & Path.GetFileNameWithoutExtension(_sLoadedJPG)
         ' The .jgw must be written before this, because tiling reads it through
         ' GetWorldFileCoords. Extensions other than TIF, JPG and BMP produce no tiles.
         CarveRasterTiles(sNewJPG, sTargetFolder)

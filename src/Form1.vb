@@ -27,6 +27,8 @@ Public Class Form1
         picBox.SizeMode = PictureBoxSizeMode.Zoom
 
         _bmp = New Bitmap(sFile)
+        ' A second plan replaces the first, whose copies are released.
+        If _bmpLarger IsNot Nothing Then _bmpPreview.Dispose() : _bmpLarger.Dispose()
 
         ' The preview is one tenth of the original size. Clicked control points are measured on
         ' this copy after rotation.
@@ -47,6 +49,8 @@ Public Class Form1
         Dim g2 = Graphics.FromImage(_bmpLarger)
         g2.DrawImage(_bmp, New Rectangle(0, 0, _bmpLarger.Width, _bmpLarger.Height), New Rectangle(0, 0, _bmp.Width, _bmp.Height), GraphicsUnit.Pixel)
         g2.Dispose()
+        ' Only the two copies are used from here on, so the source is released and its file freed.
+        _bmp.Dispose()
 
         _sLoadedJPG = sFile
 
@@ -209,7 +213,9 @@ Public Class Form1
                 ' tile showing where the source rectangle runs past the image.
                 g.Clear(Color.Beige)
                 g.DrawImage(bmp, New Rectangle(0, 0, iGridWid, iGridHgt), New Rectangle(x * iGridWid, y * iGridHgt, iGridWid, iGridHgt), GraphicsUnit.Pixel)
+                Dim bmpShown = picBox.Image
                 picBox.Image = bmpDest
+                If bmpShown IsNot bmpDest Then bmpShown.Dispose()
                 picBox.Refresh()
                 Application.DoEvents()
                 ' File names are column x row, e.g. 2x1.JPG is the third column of the second row.
@@ -223,6 +229,9 @@ Public Class Form1
             Next
             dYNow -= dUnitHgt
         Next
+        ' Only the drawing surface is released here. bmpDest stays in picBox until btnSave_Click
+        ' shows the preview again and releases it.
+        g.Dispose()
 
         bmp.Dispose()
         bmp = Nothing
@@ -307,6 +316,7 @@ Public Class Form1
         bLrg.Save(sNewJPG, System.Drawing.Imaging.ImageFormat.Jpeg)
         iLargeWid = bLrg.Width
         iLargeHgt = bLrg.Height
+        bLrg.Dispose()
 
 
     End Sub
@@ -331,15 +341,24 @@ Public Class Form1
 
         End If
         g.Dispose()
+        redPen.Dispose()
 
+        Dim bmpOld = picBox.Image
         picBox.Image = New Bitmap(bRot)
+        bmpOld.Dispose()
+        bRot.Dispose()
 
     End Sub
 
     Private Sub RotateImageInDegs(ByVal dRot As Double)
         _dRot = dRot
         Label5.Text = "Rotate Angle: " & dRot.ToString
-        picBox.Image = RotateImage(_bmpPreview, _dRot)
+        ' Before a plan is loaded only the angle is kept, and Browse turns the plan by it.
+        If _bmpPreview IsNot Nothing Then
+            Dim bmpOld = picBox.Image
+            picBox.Image = RotateImage(_bmpPreview, _dRot)
+            If bmpOld IsNot Nothing Then bmpOld.Dispose()
+        End If
         ' Pixel points belong to one rotation angle, so changing the angle clears them and waits
         ' for point 1 again.
         txtPix1.Text = ""
@@ -371,6 +390,8 @@ Public Class Form1
 
     Private Sub picBox_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles picBox.MouseDown
 
+        ' A click before a plan is loaded sets no point.
+        If picBox.Image Is Nothing Then Exit Sub
         Dim bmp = New Bitmap(picBox.Image)
 
         ' This linear mapping assumes the image fills the whole box. That holds because
@@ -378,6 +399,7 @@ Public Class Form1
         ' result is in rotated-preview pixels.
         Dim x As Integer = bmp.Width * e.X / picBox.Width
         Dim y As Integer = bmp.Height * e.Y / picBox.Height
+        bmp.Dispose()
 
         If _iNextClickMode = 1 Then
             txtPix1.Text = x & "," & y
@@ -468,6 +490,12 @@ Public Class Form1
 
     Private Sub btnSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSave.Click
 
+        ' The world file needs a loaded plan and both control points, in pixels and on the ground.
+        If _sLoadedJPG Is Nothing Or Not (txtPix1.Text.Contains(",") And txtPix2.Text.Contains(",") And txtGround1.Text.Contains(",") And txtGround2.Text.Contains(",")) Then
+            MessageBox.Show("Load a plan and set both control points first")
+            Exit Sub
+        End If
+
         'Delete and reset zip
         Dim sZipFile As String = Path.GetDirectoryName(_sLoadedJPG) & Path.DirectorySeparatorChar & txtOverlayName.Text & "-" & txtLayerName.Text & ".zip"
         If MessageBox.Show("Save as " & sZipFile, "Save", MessageBoxButtons.OKCancel) = Windows.Forms.DialogResult.Cancel Then Exit Sub
@@ -499,8 +527,10 @@ Public Class Form1
 
         ZipFolder(sZipFile, sTargetFolder)
 
-        ' Tiling leaves the last tile in picBox, so the rotated preview is shown again.
+        ' Tiling leaves the last tile in picBox, so the rotated preview is shown again and the tile released.
+        Dim bmpTile = picBox.Image
         picBox.Image = RotateImage(_bmpPreview, _dRot)
+        bmpTile.Dispose()
 
         If Not File.Exists(sZipFile) Then
             MessageBox.Show("Unable to save ZIP")

@@ -21,6 +21,10 @@ Public Class JobTests
     <Fact>
     Sub SliderRotatesPreviewAndClearsPoints()
         Using f = ShownForm()
+            ' Before a plan is loaded the slider only keeps its angle.
+            CallPrivate(f, "trkRotate_Scroll", f.trkRotate, EventArgs.Empty)
+            Assert.Null(f.picBox.Image)
+
             LoadPlan(f, DrawPlan(4000, 3000))
             ' Above the unturned 400x300 preview, inside it once turned by 30 degrees.
             Dim ptAbove As New Point(250, 90)
@@ -42,6 +46,10 @@ Public Class JobTests
     <Fact>
     Sub ClicksFillPointsInTurn()
         Using f = ShownForm()
+            ' A click before a plan is loaded sets no point.
+            CallPrivate(f, "picBox_MouseDown", f.picBox, New MouseEventArgs(MouseButtons.Left, 1, 100, 50, 0))
+            Assert.Equal("", f.txtPix1.Text)
+
             LoadPlan(f, DrawPlan(4000, 3000))
             f.picBox.Size = New Size(250, 250)
 

@@ -56,13 +56,32 @@ Public Class SaveTests
         End Using
     End Sub
 
-    ' The branches Save rests on: Cancel at "Save as", no world file, and an extension that is not tiled.
+    ' The branches Save rests on: no plan or no control points, Cancel at "Save as", no world file,
+    ' and an extension that is not tiled.
     <Fact>
     Sub SaveWritesNothingWhereItCannot()
         Dim sPlan = DrawPlan(400, 300)
         Dim sFolder = Path.GetDirectoryName(sPlan)
+        Dim sMissing = {"Load a plan and set both control points first"}
         Using f = ShownForm()
+            f.txtPix1.Text = "10,10"
+            f.txtPix2.Text = "20,20"
+            f.txtGround1.Text = "0,0"
+            f.txtGround2.Text = "10,10"
+            Using answers As New DialogAnswers("OK")
+                f.btnSave.PerformClick()
+                Assert.Equal(sMissing, answers.Messages)
+            End Using
+
+            ' Browse clears the pixel points.
             LoadPlan(f, sPlan)
+            Using answers As New DialogAnswers("OK")
+                f.btnSave.PerformClick()
+                Assert.Equal(sMissing, answers.Messages)
+            End Using
+
+            f.txtPix1.Text = "10,10"
+            f.txtPix2.Text = "20,20"
             Using New DialogAnswers("Cancel")
                 f.btnSave.PerformClick()
             End Using

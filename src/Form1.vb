@@ -213,9 +213,7 @@ Public Class Form1
                 ' tile showing where the source rectangle runs past the image.
                 g.Clear(Color.Beige)
                 g.DrawImage(bmp, New Rectangle(0, 0, iGridWid, iGridHgt), New Rectangle(x * iGridWid, y * iGridHgt, iGridWid, iGridHgt), GraphicsUnit.Pixel)
-                Dim bmpShown = picBox.Image
-                picBox.Image = bmpDest
-                If bmpShown IsNot bmpDest Then bmpShown.Dispose()
+                ShowImage(bmpDest)
                 picBox.Refresh()
                 Application.DoEvents()
                 ' File names are column x row, e.g. 2x1.JPG is the third column of the second row.
@@ -321,6 +319,13 @@ Public Class Form1
 
     End Sub
 
+    ''' <summary>Shows bmp in picBox and releases the image that it replaces.</summary>
+    Private Sub ShowImage(ByVal bmp As Image)
+        Dim bmpOld = picBox.Image
+        picBox.Image = bmp
+        If bmpOld IsNot Nothing AndAlso bmpOld IsNot bmp Then bmpOld.Dispose()
+    End Sub
+
     Private Sub UpdatePreview()
 
         Dim bRot = RotateImage(_bmpPreview, _dRot)
@@ -343,9 +348,7 @@ Public Class Form1
         g.Dispose()
         redPen.Dispose()
 
-        Dim bmpOld = picBox.Image
-        picBox.Image = New Bitmap(bRot)
-        bmpOld.Dispose()
+        ShowImage(New Bitmap(bRot))
         bRot.Dispose()
 
     End Sub
@@ -354,11 +357,7 @@ Public Class Form1
         _dRot = dRot
         Label5.Text = "Rotate Angle: " & dRot.ToString
         ' Before a plan is loaded only the angle is kept, and Browse turns the plan by it.
-        If _bmpPreview IsNot Nothing Then
-            Dim bmpOld = picBox.Image
-            picBox.Image = RotateImage(_bmpPreview, _dRot)
-            If bmpOld IsNot Nothing Then bmpOld.Dispose()
-        End If
+        If _bmpPreview IsNot Nothing Then ShowImage(RotateImage(_bmpPreview, _dRot))
         ' Pixel points belong to one rotation angle, so changing the angle clears them and waits
         ' for point 1 again.
         txtPix1.Text = ""
@@ -528,9 +527,7 @@ Public Class Form1
         ZipFolder(sZipFile, sTargetFolder)
 
         ' Tiling leaves the last tile in picBox, so the rotated preview is shown again and the tile released.
-        Dim bmpTile = picBox.Image
-        picBox.Image = RotateImage(_bmpPreview, _dRot)
-        bmpTile.Dispose()
+        ShowImage(RotateImage(_bmpPreview, _dRot))
 
         If Not File.Exists(sZipFile) Then
             MessageBox.Show("Unable to save ZIP")

@@ -466,7 +466,7 @@ Public Class Form1
 
     End Sub
 
-    Private Sub TextBox2_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtGround1.TextChanged
+    Private Sub txtGround1_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtGround1.TextChanged
         ValidateGroundCoord(txtGround1)
     End Sub
 

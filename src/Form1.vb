@@ -193,7 +193,7 @@ Public Class Form1
         Dim bmpDest As New Bitmap(iGridWid, iGridHgt)
         Dim g = Graphics.FromImage(bmpDest)
 
-        Dim dFilePath As String
+        Dim sFilePath As String
 
         Dim sIndex As String = ""
 
@@ -217,11 +217,11 @@ Public Class Form1
                 picBox.Refresh()
                 Application.DoEvents()
                 ' File names are column x row, e.g. 2x1.JPG is the third column of the second row.
-                dFilePath = sTargetFolder & Path.DirectorySeparatorChar & x & "x" & y & ".JPG"
-                picBox.Image.Save(dFilePath, Imaging.ImageFormat.Jpeg)
+                sFilePath = sTargetFolder & Path.DirectorySeparatorChar & x & "x" & y & ".JPG"
+                picBox.Image.Save(sFilePath, Imaging.ImageFormat.Jpeg)
 
                 ' Each index line holds file name, left, top, right and bottom in ground units.
-                sIndex &= Path.GetFileName(dFilePath) & "," & dXNow & "," & dYNow & "," & dXNow + dUnitWidth & "," & dYNow - dUnitHgt & vbCrLf
+                sIndex &= Path.GetFileName(sFilePath) & "," & dXNow & "," & dYNow & "," & dXNow + dUnitWidth & "," & dYNow - dUnitHgt & vbCrLf
 
                 dXNow += dUnitWidth
             Next

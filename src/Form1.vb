@@ -123,8 +123,8 @@ Public Class Form1
 
         Dim dScaleX As Double = 0.0
         Dim dScaleY As Double = 0.0
-        Dim dAffineX As Double = 0.0
-        Dim dAffineY As Double = 0.0
+        Dim dXpixs As Double = 0.0
+        Dim dYpixs As Double = 0.0
         Dim sJGW As String = System.IO.Path.ChangeExtension(sFile, ".jgw")
         If Not File.Exists(sJGW) Then Return False
 
@@ -133,7 +133,7 @@ Public Class Form1
         'Rotation term for column
         'Scale dimension y: size of pixel in Y dimension (negative size means positive Y upward!)
 
-        If Not GetImageExtents(sFile, dAffineX, dAffineY) Then Return False
+        If Not GetImageExtents(sFile, dXpixs, dYpixs) Then Return False
 
         Dim reader As New StreamReader(sJGW)
         Dim s = reader.ReadLine
@@ -149,10 +149,10 @@ Public Class Form1
         dY = pelritoUtils.ToDouble(s)
 
         'Get extents. We know scale, and #pixels. just need to pick an arbitrary pixel to ref from
-        dExtentsX = dAffineX * dScaleX
+        dExtentsX = dXpixs * dScaleX
         ' Extents are pixels times pixel size, e.g. 3605 * 0.2219 = 800. dY is then moved from the
         ' top edge to the bottom edge.
-        dExtentsY = dAffineY * (-dScaleY)
+        dExtentsY = dYpixs * (-dScaleY)
         'now calc 3rd corner instead of upper-left like others do
         dY = dY - dExtentsY
 

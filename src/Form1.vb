@@ -283,17 +283,17 @@ Public Class Form1
         Dim wr = New StreamWriter(sJGWFile)
 
         ' Ground X of the image's left edge (pixel X 0). With the numbers above, 100 - 20*2 = 60.
-        Dim dRotXX = pelritoUtils.getCSVField(0, txtGround1.Text, ",") - pelritoUtils.getCSVField(0, txtPix1.Text, ",") * dPixToLLat
+        Dim dLeftX = pelritoUtils.getCSVField(0, txtGround1.Text, ",") - pelritoUtils.getCSVField(0, txtPix1.Text, ",") * dPixToLLat
 
-        Dim dXx = dRotXX + picBox.Image.Width * dPixToLLat
+        Dim dRightX = dLeftX + picBox.Image.Width * dPixToLLat
         ' Ground Y of the top edge. Pixel Y grows downward while ground Y grows upward, so the
         ' offset is added. For example, ground Y 500 at pixel Y 30 gives 560.
-        Dim dXy = pelritoUtils.getCSVField(1, txtGround1.Text, ",") + pelritoUtils.getCSVField(1, txtPix1.Text, ",") * dPixToLLat
+        Dim dTopY = pelritoUtils.getCSVField(1, txtGround1.Text, ",") + pelritoUtils.getCSVField(1, txtPix1.Text, ",") * dPixToLLat
 
         ' picBox.Image must still be the rotated preview here. Its width times the scale is the
         ' ground width, which is spread over the saved large image's pixels. For example, 400 px *
         ' 2 = 800 units over 3605 px gives about 0.2219 per pixel.
-        Dim WidthRW = (dXx - dRotXX) / iLargeWid
+        Dim WidthRW = (dRightX - dLeftX) / iLargeWid
 
         ' The world file lines are pixel X size, two rotation terms, negative pixel Y size, then
         ' upper-left X and Y. The rotation terms are 0 because the rotation is already drawn into
@@ -302,8 +302,8 @@ Public Class Form1
         wr.WriteLine("0")
         wr.WriteLine("0")
         wr.WriteLine(WidthRW * -1)
-        wr.WriteLine(dRotXX)
-        wr.WriteLine(dXy)
+        wr.WriteLine(dLeftX)
+        wr.WriteLine(dTopY)
 
         wr.Close()
 

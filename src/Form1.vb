@@ -391,14 +391,12 @@ Public Class Form1
 
         ' A click before a plan is loaded sets no point.
         If picBox.Image Is Nothing Then Exit Sub
-        Dim bmp = New Bitmap(picBox.Image)
 
         ' This linear mapping assumes the image fills the whole box. That holds because
         ' Form1_Resize keeps picBox square and RotateImage always returns a square image. The
         ' result is in rotated-preview pixels.
-        Dim x As Integer = bmp.Width * e.X / picBox.Width
-        Dim y As Integer = bmp.Height * e.Y / picBox.Height
-        bmp.Dispose()
+        Dim x As Integer = picBox.Image.Width * e.X / picBox.Width
+        Dim y As Integer = picBox.Image.Height * e.Y / picBox.Height
 
         If _iNextClickMode = 1 Then
             txtPix1.Text = x & "," & y

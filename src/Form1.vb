@@ -348,8 +348,7 @@ Public Class Form1
         g.Dispose()
         redPen.Dispose()
 
-        ShowImage(New Bitmap(bRot))
-        bRot.Dispose()
+        ShowImage(bRot)
 
     End Sub
 
